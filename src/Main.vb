@@ -10,7 +10,7 @@ Public Class Main
             ' ライセンス消費済みかどうか
             If License.getLicense() = False Then
                 ' 未登録
-                Dim fmStartUp As New FrmSt
+                Dim fmStartUp As New FrmLicense
                 Dim result As DialogResult = fmStartUp.ShowDialog()
                 ' A form shown with ShowDialog is not disposed on close, so dispose it here.
                 fmStartUp.Dispose()
