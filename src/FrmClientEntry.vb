@@ -225,7 +225,7 @@ Public Class FrmClientEntry
             find = False
             ' Add is allowed only when the lookup by name and birthday succeeds and returns no
             ' rows; a failed lookup is refused as well.
-            If sqlCom.getClientList(dtCom, "", txtName.Text.Trim, txtBirthday.Text.Trim) = True Then
+            If sqlCom.getClientList(dtCom, "", txtName.Text.Trim, txtBirthday.Text.Trim, "") = True Then
                 If dtCom.Rows.Count <= 0 Then
                     find = True
                 End If
