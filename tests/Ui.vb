@@ -44,7 +44,9 @@ Public Class Ui
                         shown.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                         f.DialogResult = answer
                     ElseIf onDialog IsNot Nothing Then
-                        onDialog(f)
+                        ' Later, so that this tick ends and the next one can answer the dialog's
+                        ' own message boxes (Mono does not tick a timer that is still busy).
+                        f.BeginInvoke(onDialog, f)
                     End If
                 Next
             End Sub
