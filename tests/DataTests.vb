@@ -30,14 +30,12 @@ Public Class DataTests
     Public Sub ResidentListFiltersAndHidesTheDeleted()
         Ui.LoggedIn()
         Assert.Equal(0, sql.getMaxClientId())
-        Assert.True(sql.setClientAdd("1", "1", "山田太郎", "ヤマダタロウ", "1940/03/07", "101"))
-        Assert.True(sql.setClientAdd("2", "2", "山田花子", "ヤマダハナコ", "1945/11/20", "102"))
-        Assert.True(sql.setClientAdd("3", "2", "佐藤花子", "サトウハナコ", "1945/11/20", "102"))
+        Ui.AddResidents()
 
         Dim dt As New DataTable
         Assert.True(sql.getClientList(dt, "1"))
         Assert.Equal("1940/03/07", dt.Rows(0)("BIRTHDAY"))
-        Assert.Equal({"1", "2"}, clients("", "山田", "", ""))
+        Assert.Equal({"1", "3"}, clients("", "山田", "", ""))
         Assert.Equal({"2", "3"}, clients("", "", "1945/11/20", ""))
         Assert.Equal({"2", "3"}, clients("", "", "", "102"))
         Assert.Equal({"3"}, clients("3", "", "", ""))
@@ -117,7 +115,7 @@ Public Class DataTests
     <Fact>
     Public Sub OptimizeCompactsAndCanRunAgain()
         Ui.LoggedIn()
-        sql.setClientAdd("1", "1", "山田太郎", "ヤマダタロウ", "1940/03/07", "101")
+        Ui.AddResidents()
         For i As Integer = 1 To 2
             sql.closeDatabase()
             Assert.True(sql.optimize())
@@ -125,7 +123,7 @@ Public Class DataTests
             Assert.True(File.Exists(Path.Combine(strDir, "mideLinOld.mdb")))
             Assert.False(File.Exists(Path.Combine(strDir, "mideLinNewDb.mdb")))
             Assert.True(sql.openDatabase("admin", "admin", ""))
-            Assert.Equal(1, sql.getMaxClientId())
+            Assert.Equal(3, sql.getMaxClientId())
         Next
     End Sub
 

@@ -173,10 +173,8 @@ Public Class ScreenTests
     <Fact>
     Public Sub SearchFillsEachScreenWithTheChosenRow()
         Ui.LoggedIn()
-        Dim sql As SqlAbstract = SqlAbstract.Create()
-        sql.setClientAdd("1", "1", "山田太郎", "ヤマダタロウ", "1940/03/07", "101")
-        sql.setClientAdd("2", "2", "佐藤花子", "サトウハナコ", "1945/11/20", "102")
-        sql.setUserAdd("2", "suzuki", "pass2", "1")
+        Ui.AddResidents()
+        SqlAbstract.Create().setUserAdd("2", "suzuki", "pass2", "1")
 
         Dim grid As New List(Of String)
         Dim fc As New FrmClientEntry
@@ -184,7 +182,8 @@ Public Class ScreenTests
         fc.rdoChg.Checked = True
         Ui.Run(Sub() fc.cmdSel.PerformClick(), DialogResult.OK, pick("2", grid))
         Assert.Equal({"ID", "氏名", "フリガナ", "生年月日", "性別", "病室No", _
-                      "1|山田太郎|ヤマダタロウ|1940/03/07|男性|101", "2|佐藤花子|サトウハナコ|1945/11/20|女性|102"}, grid)
+                      "1|山田太郎|ヤマダタロウ|1940/03/07|男性|101", "2|佐藤花子|サトウハナコ|1945/11/20|女性|102", _
+                      "3|山田花子|ヤマダハナコ|1945/11/20|女性|102"}, grid)
         Assert.Equal("佐藤花子", fc.txtName.Text)
         Assert.True(fc.rdoWoman.Checked)
 
@@ -207,10 +206,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub SearchFiltersByIdNameAndRoom()
         Ui.LoggedIn()
-        Dim sql As SqlAbstract = SqlAbstract.Create()
-        sql.setClientAdd("1", "1", "山田太郎", "ヤマダタロウ", "1940/03/07", "101")
-        sql.setClientAdd("2", "2", "佐藤花子", "サトウハナコ", "1945/11/20", "102")
-        sql.setClientAdd("3", "2", "山田花子", "ヤマダハナコ", "1945/11/20", "102")
+        Ui.AddResidents()
         Dim fs As New FrmSeek("FrmClientEntry")
         fs.Show()
         Dim ids = Function() DirectCast(fs.dataGrid1.DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r(0))).ToArray()
@@ -237,7 +233,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub VitalReadingsAreStoredChangedCheckedAndCleared()
         Ui.LoggedIn()
-        SqlAbstract.Create().setClientAdd("1", "1", "山田太郎", "ヤマダタロウ", "1940/03/07", "101")
+        Ui.AddResidents()
         Dim fv As New FrmVital
         fv.Show()
         fv.cmbId.SelectedIndex = 0
@@ -279,7 +275,7 @@ Public Class ScreenTests
     <Fact>
     Public Sub DateButtonRenamesTheNewColumnAndRefusesNoHourOrAnEqualName()
         Ui.LoggedIn()
-        SqlAbstract.Create().setClientAdd("1", "1", "山田太郎", "ヤマダタロウ", "1940/03/07", "101")
+        Ui.AddResidents()
         Dim dtDay As Date = Today.AddDays(-1)
         addVital(dtDay.ToString("yyyy/MM/dd") & " 09:00:00")
         Dim fv As New FrmVital

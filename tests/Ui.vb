@@ -27,6 +27,14 @@ Public Class Ui
         Assert.Equal(DialogResult.OK, fm.DialogResult)
     End Sub
 
+    ''' <summary>Three residents: 1 山田太郎 (room 101), 2 佐藤花子 and 3 山田花子 (both room 102).</summary>
+    Public Shared Sub AddResidents()
+        Dim sql As SqlAbstract = SqlAbstract.Create()
+        sql.setClientAdd("1", "1", "山田太郎", "ヤマダタロウ", "1940/03/07", "101")
+        sql.setClientAdd("2", "2", "佐藤花子", "サトウハナコ", "1945/11/20", "102")
+        sql.setClientAdd("3", "2", "山田花子", "ヤマダハナコ", "1945/11/20", "102")
+    End Sub
+
     ''' <summary>
     ''' Runs the action, answers every message box with the answer and hands every other dialog
     ''' that opens to onDialog. Returns the texts of the message boxes in the order shown.
