@@ -7,6 +7,15 @@ Public Class ScreenTests
         Return dt.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("ID"))).ToArray()
     End Function
 
+    ''' <summary>Logs in and opens the resident register in add mode.</summary>
+    Private Shared Function clientRegisterInAddMode() As FrmClientEntry
+        Ui.LoggedIn()
+        Dim fm As New FrmClientEntry
+        fm.Show()
+        fm.rdoAdd.Checked = True
+        Return fm
+    End Function
+
     ''' <summary>Fills the resident register in add mode and presses 登録, answering Yes.</summary>
     Private Shared Function addClient(ByVal fm As FrmClientEntry, ByVal strName As String, ByVal strKana As String, _
                                       ByVal strBirthday As String, ByVal blnSex As Boolean, ByVal strRoom As String) As List(Of String)
@@ -63,10 +72,7 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub ResidentIsAddedChangedAndDeleted()
-        Ui.LoggedIn()
-        Dim fm As New FrmClientEntry
-        fm.Show()
-        fm.rdoAdd.Checked = True
+        Dim fm As FrmClientEntry = clientRegisterInAddMode()
         Assert.Equal("1", fm.cmbId.Text)
         Dim shown As List(Of String) = addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "101")
         Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD)}, shown)
@@ -100,10 +106,7 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub ResidentRegisterRefusesBadInputEachWithItsOwnMessage()
-        Ui.LoggedIn()
-        Dim fm As New FrmClientEntry
-        fm.Show()
-        fm.rdoAdd.Checked = True
+        Dim fm As FrmClientEntry = clientRegisterInAddMode()
         Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_KANA)}, addClient(fm, "山田太郎", "やまだたろう", "1940/03/07", True, "101"))
         Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_BATHDAY_SURA)}, addClient(fm, "山田太郎", "ヤマダタロウ", "03/07/1940", True, "101"))
         Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_SEXSEL)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", False, "101"))
@@ -112,10 +115,7 @@ Public Class ScreenTests
 
     <Fact>
     Public Sub SameNameAndBirthdayIsRefusedButAnotherBirthdayIsAccepted()
-        Ui.LoggedIn()
-        Dim fm As New FrmClientEntry
-        fm.Show()
-        fm.rdoAdd.Checked = True
+        Dim fm As FrmClientEntry = clientRegisterInAddMode()
         Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "101"))
         Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_DOUBLE)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "102"))
         Assert.Equal({"1"}, clientIds())
