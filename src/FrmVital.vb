@@ -1213,11 +1213,11 @@ Public Class FrmVital
         If System.Windows.Forms.DialogResult.OK = iDateTimeIf.ShowDialog Then
             Dim strChg As String
             strChg = FrmDateTime.getAfterDate
-            data1.Columns.Item(data1.Columns.Count - 1).ColumnName = strChg
 
             Dim col As DataGridTableStyle = dataGrid1.TableStyles(0)
             col.GridColumnStyles.Item(data1.Columns.Count - 1).MappingName = strChg
             col.GridColumnStyles.Item(data1.Columns.Count - 1).HeaderText = strChg
+            data1.Columns.Item(data1.Columns.Count - 1).ColumnName = strChg
             dataGrid1.CurrentCell = New System.Windows.Forms.DataGridCell(0, data1.Columns.Count)
 
             ' Makes the next save check that the renamed column holds a reading.

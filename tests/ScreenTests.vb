@@ -296,6 +296,7 @@ Public Class ScreenTests
         Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_DATETIME_NOTIME), Msg.getMsg(eMsgPlanet.ERR_FRM_DATETIME_EQUAL)}, shown)
         Dim strNew As String = dtDay.ToString("MM/dd") & " 10時"
         Assert.Equal(strNew, fv.dataGrid1.TableStyles(0).GridColumnStyles(1).HeaderText)
+        Assert.Equal(strNew, fv.dataGrid1.TableStyles(0).GridColumnStyles(1).PropertyDescriptor.Name)
         Assert.Equal(1, fv.dataGrid1.CurrentCell.ColumnNumber)
 
         fv.dataGrid1(0, 1) = "37.1"
