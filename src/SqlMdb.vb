@@ -134,7 +134,7 @@ Public Class SqlMdb
             'ログインIDとパスワード、キャラクタセットをテーブルから取得する。
             m_oCommand.Parameters.Clear()
             ' The lookup is by NAME, not ID.
-            m_oCommand.CommandText = "SELECT * FROM USER_MST WHERE NAME=?"
+            m_oCommand.CommandText = "SELECT * FROM USER_MST WHERE NAME=? AND ISNULL(DEL_FLG)"
             Call addParam(OleDbType.VarWChar, strId)
             oDr = m_oCommand.ExecuteReader()
 

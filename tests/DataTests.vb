@@ -49,7 +49,7 @@ Public Class DataTests
     End Sub
 
     <Fact>
-    Public Sub UserPasswordIsStoredEncryptedAndListedPlainAndDeletedUsersAreHidden()
+    Public Sub UserPasswordIsStoredEncryptedAndListedPlainAndDeletedUsersAreHiddenAndCannotLogIn()
         Ui.LoggedIn()
         Assert.True(sql.setUserAdd("2", "suzuki", "pass2", "1"))
         Using oConn As New SqliteConnection("Data Source=" & Path.Combine(Application.StartupPath, "mideLin.mdb"))
@@ -66,6 +66,7 @@ Public Class DataTests
         dt = New DataTable
         Assert.True(sql.getUserList(dt, "", "suzuki"))
         Assert.Equal(0, dt.Rows.Count)
+        Assert.False(sql.openDatabase("suzuki", "pass2", ""))
     End Sub
 
     Private Shared Function vitalRow(ByVal strDate As String, ByVal strKt As String, ByVal strHr As String) As DataRow
