@@ -71,6 +71,7 @@ Partial Public Class FrmUserEntry
         If frmClientSeek.ShowDialog() = DialogResult.OK Then
             Call setFrmData(FrmSeek.rowSel)
         End If
+        frmClientSeek.Dispose()
         Call Me.Show()
 
     End Sub
@@ -89,6 +90,8 @@ Partial Public Class FrmUserEntry
 
         If "1" = row.Item("AUTHORITY") Then
             rdoAll.Checked = True
+        Else
+            rdoAll.Checked = False
         End If
 
     End Sub
@@ -295,6 +298,11 @@ Partial Public Class FrmUserEntry
                 Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_NAME_DOUBLE), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
                 Return False
             End If
+        End If
+
+        '削除の場合、ロックされたパスワードと権限はチェックしない
+        If rdoDel.Checked = True Then
+            Return True
         End If
 
         'パスワード設定

@@ -308,7 +308,7 @@ Public Class UtilShard
     '******************************************************************
     Public Shared Function chkPwd(ByVal str As String) As Boolean
         Try
-            Dim flg As Boolean = System.Text.RegularExpressions.Regex.IsMatch(str, "[0-9a-zA-Z]")
+            Dim flg As Boolean = System.Text.RegularExpressions.Regex.IsMatch(str, "^[0-9a-zA-Z_]+$")
 
             Return flg
 

@@ -140,6 +140,8 @@ Public Class ScreenTests
         Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD)}, add("suzuki", "pass2", "pass2"))
         Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_NAME_DOUBLE)}, add("suzuki", "pass3", "pass3"))
         Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_SAME)}, add("tanaka", "pass3", "pass4"))
+        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_CHAR)}, add("tanaka", "pa ss!", "pa ss!"))
+        SqlAbstract.Create().setUserAdd("3", "sato", "pass3", "")
 
         fm.rdoChg.Checked = True
         fm.cmbId.SelectedIndex = 1
@@ -149,10 +151,16 @@ Public Class ScreenTests
         fm.txtPasswdIdentify.Text = "newpass"
         Ui.Run(Sub() fm.cmdEntry.PerformClick(), DialogResult.Yes)
         Assert.True(SqlAbstract.Create().openDatabase("suzuki", "newpass", ""))
+        Assert.True(fm.rdoAll.Checked)
+        fm.cmbId.SelectedIndex = 2
+        Assert.False(fm.rdoAll.Checked)
 
+        ' A user without authority is deleted too, although the authority radio is locked.
         fm.rdoDel.Checked = True
-        fm.cmbId.SelectedIndex = 1
-        Ui.Run(Sub() fm.cmdEntry.PerformClick(), DialogResult.Yes)
+        For Each iIdx As Integer In {2, 1}
+            fm.cmbId.SelectedIndex = iIdx
+            Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_DEL)}, Ui.Run(Sub() fm.cmdEntry.PerformClick(), DialogResult.Yes))
+        Next
         Assert.Equal({1}, fm.cmbId.Items.Cast(Of Object)().Select(Function(o) CInt(o)))
     End Sub
 
