@@ -339,6 +339,7 @@ Public Class FrmVital
             Me.cmbId.Text = CType(FrmSeek.rowSel(0), String)
             Me.txtName.Text = CType(FrmSeek.rowSel(1), String)
         End If
+        SeekIf.Dispose()
 
         Me.Show()
 
@@ -375,8 +376,8 @@ Public Class FrmVital
     End Sub
 
     ''' <summary>
-    ''' Paints the box gray and clears graphViewFlg, so OnResize does not redraw from a grid that is
-    ''' no longer bound.
+    ''' Paints the box gray, drops the chart image and clears graphViewFlg, so OnResize does not
+    ''' redraw from a grid that is no longer bound.
     ''' </summary>
     Private Sub lineGraphCrea()
 
@@ -394,6 +395,9 @@ Public Class FrmVital
 
 
         g.FillRectangle(Brushes.Gray, 0, 0, iWidth, iHeight)
+        p.Dispose()
+        g.Dispose()
+        pictureBox1.Image = Nothing
         graphViewFlg = False
 
     End Sub
@@ -433,6 +437,7 @@ Public Class FrmVital
         Dim dStepHeihgt As Double = (iHeight - iMarginHeight * 2) / iWmx
 
         With pictureBox1
+            If .Image IsNot Nothing Then .Image.Dispose()
             .Image = New Bitmap(.Size.Width, .Size.Height)
         End With
         Dim g As Graphics
@@ -548,10 +553,10 @@ Public Class FrmVital
                     Dim blSt As Boolean = False
                     Dim nowData As String = data1.Rows.Item(iRow).Item(iCol).Trim
 
-                    If "" <> nowData Then
+                    If Double.TryParse(nowData, Nothing) Then
                         st.X = CInt(dDataMarginY * iCol + iDataStause)
                         ' Maps a value to y, measured from the bottom margin. A temperature of 37
-                        ' gives 128 - (3 * 15.4 + 10) ≈ 72. The cell must parse as a number.
+                        ' gives 128 - (3 * 15.4 + 10) ≈ 72. A cell that is no number counts as blank.
                         st.Y = CInt(iHeight - ((Double.Parse(nowData) - iValueMin(iRow)) * dHightStep(iRow) + iMarginHeight))
                     Else
                         If Not stSave.IsEmpty And Not blSt Then
@@ -566,7 +571,7 @@ Public Class FrmVital
                         nextData = data1.Rows.Item(iRow).Item(iCol + 1).Trim
                     End If
 
-                    If "" <> nextData Then
+                    If Double.TryParse(nextData, Nothing) Then
                         ed.X = CInt(dDataMarginY * (iCol + 1) + iDataStause)
                         ed.Y = CInt(iHeight - ((Double.Parse(nextData) - iValueMin(iRow)) * dHightStep(iRow) + iMarginHeight))
                     Else
@@ -592,6 +597,7 @@ Public Class FrmVital
             End If
         Next iRow
 
+        l1.Dispose()
         p.Dispose()
         g.Dispose()
 
@@ -783,11 +789,14 @@ Public Class FrmVital
     End Sub
 
     ''' <summary>
-    ''' Controls are resized first. The chart is redrawn only when one is shown, because the redraw
-    ''' reads the grid's data source.
+    ''' Controls are resized first, but not while the form is minimized. The chart is redrawn only
+    ''' when one is shown, because the redraw reads the grid's data source.
     ''' </summary>
     Protected Overrides Sub OnResize(ByVal e As EventArgs)
 
+        If Me.WindowState = FormWindowState.Minimized Then
+            Exit Sub
+        End If
         chgSize()
         If graphViewFlg Then
             lineGraph()
@@ -1092,8 +1101,9 @@ Public Class FrmVital
 
     ''' <summary>
     ''' Rebuilds the table from the database and compares it with the grid cell by cell, by
-    ''' position, so a renamed column still matches. The first difference is reported and returns
-    ''' False. seekDateGet also resets the date button's enabled state.
+    ''' position, so a renamed column still matches. Only the columns both tables hold are compared,
+    ''' since the rebuilt one gains a column once the hour has passed. The first difference is
+    ''' reported and returns False. seekDateGet also resets the date button's enabled state.
     ''' </summary>
     Private Function chkChg() As Boolean
 
@@ -1111,7 +1121,7 @@ Public Class FrmVital
         Dim iCol As Integer
 
         For iRow = 0 To dt2.Rows.Count - 1
-            For iCol = 0 To dt2.Columns.Count - 1
+            For iCol = 0 To Math.Min(dt2.Columns.Count, dt.Columns.Count) - 1
                 If dt2.Rows(iRow).Item(iCol) <> dt.Rows(iRow).Item(iCol) Then
                     Dim dMsg As String
 

@@ -261,6 +261,8 @@ Public Class ScreenTests
         Assert.Equal({"36.5|90|0|0|0|0"}, storedVitals())
 
         fv.dataGrid1(1, 0) = "abc"
+        ' The chart is redrawn on a resize before the check has seen the cell.
+        fv.Width += 10
         Dim shown As List(Of String) = Ui.Run(Sub() fv.cmdUpdate.PerformClick(), DialogResult.Yes)
         Assert.EndsWith("2行目に" & Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_DIGIT), shown.Last())
         fv.dataGrid1(1, 0) = "90"
@@ -269,12 +271,15 @@ Public Class ScreenTests
         Assert.EndsWith("1行目に" & Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_DOUBLE), shown.Last())
         Assert.Equal({"36.5|90|0|0|0|0"}, storedVitals())
 
-        ' Unsaved changes keep the screen open; クリア drops them.
+        ' Unsaved changes keep the screen open; クリア drops them and the chart.
         shown = Ui.Run(Sub() fv.cmdCancel.PerformClick(), DialogResult.OK)
         Assert.EndsWith(Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_CHG), shown.Single())
         Assert.True(fv.Visible)
         fv.cmdCrear.PerformClick()
         Assert.Null(fv.dataGrid1.DataSource)
+        Dim bmp As New Bitmap(fv.pictureBox1.Width, fv.pictureBox1.Height)
+        fv.pictureBox1.DrawToBitmap(bmp, New Rectangle(Point.Empty, bmp.Size))
+        Assert.Equal(Color.Gray.ToArgb(), bmp.GetPixel(5, 5).ToArgb())
         Assert.Equal("", fv.txtName.Text)
         fv.cmdCancel.PerformClick()
         Assert.True(fv.IsDisposed)
