@@ -438,6 +438,7 @@ Public Class FrmClientEntry
             setFrmData(FrmSeek.rowSel)
 
         End If
+        FrmSeek.Dispose()
         Me.Show()
 
     End Sub

@@ -187,6 +187,8 @@ Partial Public Class FrmSeek
         Me.cmbId.SelectedIndex = -1
         Me.cmbId.Text = ""
         Me.txtName.Text = ""
+        Me.cmbSickRoomNo.SelectedIndex = -1
+        Me.cmbSickRoomNo.Text = ""
 
         '一覧表のクリア
         Me.dataGrid1.DataSource = Nothing
