@@ -47,9 +47,9 @@ Public Class FrmClientEntry
         '確認
         If rdoAdd.Checked = True Or rdoChg.Checked = True Then
 			' Add and change share one confirmation message; delete has its own.
-			OKCancel = MsgBox(Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD), vbYesNo, Msg.getMsg(eMsgPlanet.MSG_TAITOL_CONF))
+			OKCancel = MsgBox(Msg.getMsg(eMsg.MSG_FRM_CLIENT_ADD), vbYesNo, Msg.getMsg(eMsg.MSG_TAITOL_CONF))
         Else
-			OKCancel = MsgBox(Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_DEL), vbYesNo, Msg.getMsg(eMsgPlanet.MSG_TAITOL_CONF))
+			OKCancel = MsgBox(Msg.getMsg(eMsg.MSG_FRM_CLIENT_DEL), vbYesNo, Msg.getMsg(eMsg.MSG_TAITOL_CONF))
         End If
         '
         If OKCancel <> vbYes Then
@@ -77,7 +77,7 @@ Public Class FrmClientEntry
                                txtFurigana.Text, _
                                txtBirthday.Text, _
                                txtSickRoomNo.Text) = False Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_ADD), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_ADD), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                 Exit Sub
             End If
             'IDリスト
@@ -99,7 +99,7 @@ Public Class FrmClientEntry
                                txtFurigana.Text, _
                                txtBirthday.Text, _
                                txtSickRoomNo.Text) = False Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_CHG), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_CHG), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                 Exit Sub
             End If
             'Controlに表示
@@ -108,7 +108,7 @@ Public Class FrmClientEntry
         '
         If rdoDel.Checked = True Then           'DELETE
             If sql.setClientDel(cmbId.Text) = False Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                 Exit Sub
             End If
             ' Vital rows are looked up only after the client delete succeeded, and setVitalDel
@@ -116,13 +116,13 @@ Public Class FrmClientEntry
             Dim dt As New DataTable
             '実績データの存在を確認する
             If sql.getVitalList(dt, cmbId.Text) = False Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                 Exit Sub
             End If
             '実績済みの場合
             If 0 < dt.Rows.Count Then
                 If sql.setVitalDel(cmbId.Text) = False Then
-                    MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                    MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     Exit Sub
                 End If
             End If
@@ -147,7 +147,7 @@ Public Class FrmClientEntry
         Try
             d = DateTime.Parse(day)
         Catch ex_r As Exception
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_BATHDAY), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_BATHDAY), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End Try
 
@@ -156,7 +156,7 @@ Public Class FrmClientEntry
         ' index 4; the length test keeps Chars(4) in range.
         If s_data.Length < 5 OrElse "/" <> s_data.Chars(4) Then
             '正常な日付だけど、和暦でのチェックのため
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_BATHDAY_SURA), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_BATHDAY_SURA), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
 
@@ -173,37 +173,37 @@ Public Class FrmClientEntry
         Dim sql As SqlAbstract
         '必須
         If rdoAdd.Checked = False And rdoChg.Checked = False And rdoDel.Checked = False Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_DATASEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_DATASEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         '必須
         If cmbId.Text.Trim.Length < 1 Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_ID_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_ID_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         '数値
         If UtilShard.chkDigit(cmbId.Text.Trim) = False Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_ID), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_ID), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         '必須
         If rdoMan.Checked = False And rdoWoman.Checked = False Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_SEXSEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_SEXSEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         '必須
         If txtName.Text.Trim.Length < 1 Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_NAME), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_NAME), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         '必須
         If txtFurigana.Text.Trim.Length < 1 Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_FURI), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_FURI), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         'カナ
         If UtilShard.chkKatakana(txtFurigana.Text.Trim) = False Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_KANA), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_KANA), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         'yyyy/mm/dd
@@ -213,7 +213,7 @@ Public Class FrmClientEntry
 
         '英数小文字大文字
         If UtilShard.chkAlphaDigit(txtSickRoomNo.Text.Trim) = False Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_SICK_ROOM_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_SICK_ROOM_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
 
@@ -232,7 +232,7 @@ Public Class FrmClientEntry
             End If
 
             If find = False Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_DOUBLE), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_DOUBLE), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
                 Return False
             End If
         End If
@@ -426,7 +426,7 @@ Public Class FrmClientEntry
 
         '処理選択
         If rdoAdd.Checked = False And rdoChg.Checked = False And rdoDel.Checked = False Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_SEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_SEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Exit Sub
         End If
 

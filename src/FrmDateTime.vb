@@ -95,12 +95,12 @@ Public Class FrmDateTime
         Dim i_ As Integer
 
         If 0 > cmbTime.SelectedIndex Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_DATETIME_NOTIME), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_DATETIME_NOTIME), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
             Exit Function
         End If
 
         If Me.lblAfterData.Text = Me.lblBeforeData.Text Then
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_DATETIME_EQUAL), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_FRM_DATETIME_EQUAL), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
             Exit Function
         End If
 
@@ -108,7 +108,7 @@ Public Class FrmDateTime
         ' already covers.
         For i_ = 0 To m_oTable.Columns.Count - 2
             If Me.lblAfterData.Text = m_oTable.Columns(i_).ColumnName Then
-                MsgBox(lblAfterData.Text & Msg.getMsg(eMsgPlanet.ERR_FRM_DATETIME_DOUBLE), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(lblAfterData.Text & Msg.getMsg(eMsg.ERR_FRM_DATETIME_DOUBLE), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                 Exit Function
             End If
         Next

@@ -34,7 +34,7 @@ Public Class FrmLogin
         Else
             ' Abort, not Cancel, tells the caller the open failed rather than being dismissed.
             MyBase.DialogResult = DialogResult.Abort
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_DB_OPEN), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_DB_OPEN), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
         End If
 
         Me.Close()

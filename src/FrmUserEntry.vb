@@ -61,7 +61,7 @@ Partial Public Class FrmUserEntry
     Private Sub cmdSel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSel.Click
         'データ処理選択が選択されていない場合
         If rdoAdd.Checked = False And rdoChg.Checked = False And rdoDel.Checked = False Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_SEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_SEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Exit Sub
         End If
 
@@ -190,15 +190,15 @@ Partial Public Class FrmUserEntry
         If rdoAdd.Checked = True Or rdoChg.Checked = True Then
             '新規追加or修正の場合
             If Microsoft.VisualBasic.MsgBoxResult.Yes <> _
-                Microsoft.VisualBasic.MsgBox(Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD), _
-                               MsgBoxStyle.YesNo, Msg.getMsg(eMsgPlanet.MSG_TAITOL_CONF)) Then
+                Microsoft.VisualBasic.MsgBox(Msg.getMsg(eMsg.MSG_FRM_CLIENT_ADD), _
+                               MsgBoxStyle.YesNo, Msg.getMsg(eMsg.MSG_TAITOL_CONF)) Then
                 Exit Sub
             End If
         Else
             '削除の場合
             If Microsoft.VisualBasic.MsgBoxResult.Yes <> _
-            Microsoft.VisualBasic.MsgBox(Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_DEL), _
-                           MsgBoxStyle.YesNo, Msg.getMsg(eMsgPlanet.MSG_TAITOL_CONF)) Then
+            Microsoft.VisualBasic.MsgBox(Msg.getMsg(eMsg.MSG_FRM_CLIENT_DEL), _
+                           MsgBoxStyle.YesNo, Msg.getMsg(eMsg.MSG_TAITOL_CONF)) Then
                 Exit Sub
             End If
         End If
@@ -217,7 +217,7 @@ Partial Public Class FrmUserEntry
             '新規追加の場合
             If .rdoAdd.Checked = True Then
                 If _sql.setUserAdd(.cmbId.Text, .txtName.Text, .txtPasswd.Text, sAuthority) = False Then
-                    Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_ADD), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                    Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_ADD), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     Exit Sub
                 Else
                     'データ登録後処理
@@ -233,7 +233,7 @@ Partial Public Class FrmUserEntry
             '修正の場合
             If .rdoChg.Checked = True Then
                 If _sql.setUserChg(.cmbId.Text, .txtName.Text, .txtPasswd.Text, sAuthority) = False Then
-                    Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_CHG), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                    Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_CHG), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     Exit Sub
                 Else
                     'データ登録後処理
@@ -245,7 +245,7 @@ Partial Public Class FrmUserEntry
             '削除の場合処理
             If .rdoDel.Checked = True Then
                 If _sql.setUserDel(.cmbId.Text) = False Then
-                    Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                    Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_DEL), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     Exit Sub
                 Else
                     'データ登録後処理
@@ -263,23 +263,23 @@ Partial Public Class FrmUserEntry
 
         'データ処理選択が選択されいない
         If rdoAdd.Checked = False And rdoChg.Checked = False And rdoDel.Checked = False Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_DATASEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_DATASEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         'ID設定
         If cmbId.Text.Trim.Length <= 0 Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_ID_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_ID_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
 
         '半角数値かどうか
         If False = UtilShard.chkDigit(cmbId.Text.Trim()) Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_ID), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_ID), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         '名称設定
         If txtName.Text.Trim.Length <= 0 Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_NAME), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_NAME), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
 
@@ -295,7 +295,7 @@ Partial Public Class FrmUserEntry
             End If
             If _bExist = False Then
                 'ユーザー重複エラー
-                Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_NAME_DOUBLE), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_NAME_DOUBLE), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
                 Return False
             End If
         End If
@@ -307,28 +307,28 @@ Partial Public Class FrmUserEntry
 
         'パスワード設定
         If txtPasswd.Text.Trim.Length <= 0 Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_PWD_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         If txtPasswdIdentify.Text.Trim.Length <= 0 Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_IDEN_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_PWD_IDEN_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
         'パスワードと確認パスワードが同じでないと設定できない
         If txtPasswd.Text <> txtPasswdIdentify.Text Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_SAME), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_PWD_SAME), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
 
         'パスワードに使用できない文字が含まれています
         If False = UtilShard.chkPwd(txtPasswd.Text.Trim()) Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_CHAR), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_PWD_CHAR), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
 
         '権限が選択されていない
         If Not (rdoAll.Checked) Then
-            Call MsgBox(Msg.getMsg(eMsgPlanet.ERR_FRM_USER_AUTHORITY_SEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_AUTHORITY_SEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
 

@@ -921,17 +921,17 @@ Public Class FrmVital
             Next
 
             If Not blFlg Then
-                If MsgBoxResult.Yes <> MsgBox(Msg.getMsg(eMsgPlanet.MSG_FRM_VITAL_ADD_NOCHG), _
+                If MsgBoxResult.Yes <> MsgBox(Msg.getMsg(eMsg.MSG_FRM_VITAL_ADD_NOCHG), _
                                            MsgBoxStyle.YesNo, _
-                                           Msg.getMsg(eMsgPlanet.MSG_TAITOL_CONF)) Then
+                                           Msg.getMsg(eMsg.MSG_TAITOL_CONF)) Then
                     Exit Sub
                 End If
             End If
         End If
 
-        If MsgBoxResult.Yes <> MsgBox(Msg.getMsg(eMsgPlanet.MSG_FRM_VITAL_ADD), _
+        If MsgBoxResult.Yes <> MsgBox(Msg.getMsg(eMsg.MSG_FRM_VITAL_ADD), _
                                     MsgBoxStyle.YesNo, _
-                                    Msg.getMsg(eMsgPlanet.MSG_TAITOL_CONF)) Then
+                                    Msg.getMsg(eMsg.MSG_TAITOL_CONF)) Then
             Exit Sub
         End If
 
@@ -1071,10 +1071,10 @@ Public Class FrmVital
                         Dim dMsg As String
                         dMsg = oTable.Columns.Item(iCol).ColumnName & _
                         "の" & (iRow + 1).ToString & "行目に" & _
-                        Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_DOUBLE)
+                        Msg.getMsg(eMsg.ERR_FRM_VITAL_DOUBLE)
                         MsgBox(dMsg, _
                                MsgBoxStyle.Exclamation, _
-                               Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                               Msg.getMsg(eMsg.ERR_TAITOL))
 
                         Return False
                     End If
@@ -1083,10 +1083,10 @@ Public Class FrmVital
                         Dim dMsg As String
                         dMsg = oTable.Columns.Item(iCol).ColumnName & _
                         "の" & (iRow + 1).ToString & "行目に" & _
-                        Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_DIGIT)
+                        Msg.getMsg(eMsg.ERR_FRM_VITAL_DIGIT)
                         MsgBox(dMsg, _
                                MsgBoxStyle.Exclamation, _
-                               Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                               Msg.getMsg(eMsg.ERR_TAITOL))
 
                         Return False
                     End If
@@ -1127,10 +1127,10 @@ Public Class FrmVital
 
                     dMsg = dt.Columns.Item(iCol).ColumnName & _
                     "　" & (iRow + 1).ToString & "行目の" & _
-                    Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_CHG)
+                    Msg.getMsg(eMsg.ERR_FRM_VITAL_CHG)
                     MsgBox(dMsg, _
                            MsgBoxStyle.Exclamation, _
-                           Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                           Msg.getMsg(eMsg.ERR_TAITOL))
                     Return False
                 End If
             Next iCol

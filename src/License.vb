@@ -60,8 +60,8 @@ Public Class License
             ' Shown only when neither check matched. A failed registry write has already shown its
             ' own box and also returns False, so the user then sees a second box.
             If flgEntry = False Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_KEY), _
-                MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_KEY), _
+                MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             End If
 
             ' True means one of the registry values was written.
@@ -129,8 +129,8 @@ Public Class License
                 Dim strEnc As String = UtilShard.EncryptRegString(m_strLicenseOk)
                 ' 書き込み
                 If False = UtilShard.setRegst(m_rKeyName, m_rValueNameLicense, strEnc) Then
-                    MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_ENTYR), _
-                    MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                    MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_ENTYR), _
+                    MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     ' The write failed and the box is already shown. Nothing is stored.
                     Return (False)
                 End If
@@ -141,8 +141,8 @@ Public Class License
 
         Catch ex As Exception
 
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_ENTYR), _
-                   MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_ENTYR), _
+                   MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
             ' スタックトレースオブジェクトを作成する
             Dim st As New System.Diagnostics.StackFrame(True)
             Dim trace As New System.Diagnostics.StackTrace(st)
@@ -190,8 +190,8 @@ Public Class License
                 Dim strEnc As String = UtilShard.EncryptRegString(strVal)
                 ' 書き込み
                 If False = UtilShard.setRegst(m_rKeyName, m_rValueNameInstDay, strEnc) Then
-                    MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_EXTRA_ENTRY), _
-                    MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                    MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_EXTRA_ENTRY), _
+                    MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     Return (False)
                 End If
                 Return (True)
@@ -201,8 +201,8 @@ Public Class License
 
         Catch ex As Exception
 
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_EXTRA_ENTRY), _
-                   MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_EXTRA_ENTRY), _
+                   MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
             ' スタックトレースオブジェクトを作成する
             Dim st As New System.Diagnostics.StackFrame(True)
             Dim trace As New System.Diagnostics.StackTrace(st)
@@ -288,8 +288,8 @@ Public Class License
             Dim strEnc As String = UtilShard.EncryptRegString(m_strLicenseNo)
             ' 書き込み
             If False = UtilShard.setRegst(m_rKeyName, m_rValueNameLicense, strEnc) Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_INIT_LICENSE), _
-                MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_INIT_LICENSE), _
+                MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
                 Return (False)
             End If
             ' インストール日
@@ -299,8 +299,8 @@ Public Class License
             Dim strVal As String = strDate.ToString("yyyy/MM/dd")
             Dim strEncDate As String = UtilShard.EncryptRegString(strVal)
             If False = UtilShard.setRegst(m_rKeyName, m_rValueNameInstDay, strEncDate) Then
-                MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_INIT_EXTRA), _
-                MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+                MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_INIT_EXTRA), _
+                MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
                 Return (False)
             End If
 
@@ -308,8 +308,8 @@ Public Class License
 
         Catch ex As Exception
 
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_LICENSE_INIT), _
-                   MsgBoxStyle.Exclamation, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_INIT), _
+                   MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             ' スタックトレースオブジェクトを作成する
             Dim st As New System.Diagnostics.StackFrame(True)
             Dim trace As New System.Diagnostics.StackTrace(st)

@@ -59,8 +59,8 @@ Public Class Main
                                                     ex.ToString(), _
                                                     EventLogEntryType.Error)
             ' Shown after logging. Main then returns and the process ends.
-            MsgBox(Msg.getMsg(eMsgPlanet.ERR_EXIT), _
-                  MsgBoxStyle.Critical, Msg.getMsg(eMsgPlanet.ERR_TAITOL))
+            MsgBox(Msg.getMsg(eMsg.ERR_EXIT), _
+                  MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
         End Try
 
     End Sub

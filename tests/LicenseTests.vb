@@ -15,7 +15,7 @@ Public Class LicenseTests
         Dim shown As List(Of String) = Ui.Run(Sub() bln = License.entry(strKey), DialogResult.OK)
 
         Assert.False(bln)
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_LICENSE_KEY)}, shown)
+        Assert.Equal({Msg.getMsg(eMsg.ERR_LICENSE_KEY)}, shown)
         Assert.False(License.getLicense())
     End Sub
 

@@ -44,7 +44,7 @@ Public Class ScreenTests
         fm.txtUserName.Text = "admin"
         fm.txtPasswd.Text = "wrong"
         Dim shown As List(Of String) = Ui.Run(Sub() fm.cmdOk.PerformClick(), DialogResult.OK)
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_DB_OPEN)}, shown)
+        Assert.Equal({Msg.getMsg(eMsg.ERR_DB_OPEN)}, shown)
         Assert.Equal(DialogResult.Abort, fm.DialogResult)
     End Sub
 
@@ -75,7 +75,7 @@ Public Class ScreenTests
         Dim fm As FrmClientEntry = clientRegisterInAddMode()
         Assert.Equal("1", fm.cmbId.Text)
         Dim shown As List(Of String) = addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "101")
-        Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD)}, shown)
+        Assert.Equal({Msg.getMsg(eMsg.MSG_FRM_CLIENT_ADD)}, shown)
         Assert.Equal({"1"}, clientIds())
         Assert.Equal("2", fm.cmbId.Text)
 
@@ -96,7 +96,7 @@ Public Class ScreenTests
         fm.rdoDel.Checked = True
         fm.cmbId.SelectedIndex = 0
         shown = Ui.Run(Sub() fm.cmdEntry.PerformClick(), DialogResult.Yes)
-        Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_DEL)}, shown)
+        Assert.Equal({Msg.getMsg(eMsg.MSG_FRM_CLIENT_DEL)}, shown)
         Assert.Empty(fm.cmbId.Items)
         Assert.Empty(clientIds())
         Dim dt As New DataTable
@@ -107,19 +107,19 @@ Public Class ScreenTests
     <Fact>
     Public Sub ResidentRegisterRefusesBadInputEachWithItsOwnMessage()
         Dim fm As FrmClientEntry = clientRegisterInAddMode()
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_KANA)}, addClient(fm, "山田太郎", "やまだたろう", "1940/03/07", True, "101"))
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_BATHDAY_SURA)}, addClient(fm, "山田太郎", "ヤマダタロウ", "03/07/1940", True, "101"))
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_SEXSEL)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", False, "101"))
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_CLIENT_KANA)}, addClient(fm, "山田太郎", "やまだたろう", "1940/03/07", True, "101"))
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_CLIENT_BATHDAY_SURA)}, addClient(fm, "山田太郎", "ヤマダタロウ", "03/07/1940", True, "101"))
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_CLIENT_SEXSEL)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", False, "101"))
         Assert.Empty(clientIds())
     End Sub
 
     <Fact>
     Public Sub SameNameAndBirthdayIsRefusedButAnotherBirthdayIsAccepted()
         Dim fm As FrmClientEntry = clientRegisterInAddMode()
-        Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "101"))
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_DOUBLE)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "102"))
+        Assert.Equal({Msg.getMsg(eMsg.MSG_FRM_CLIENT_ADD)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "101"))
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_CLIENT_DOUBLE)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1940/03/07", True, "102"))
         Assert.Equal({"1"}, clientIds())
-        Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1941/05/01", True, "102"))
+        Assert.Equal({Msg.getMsg(eMsg.MSG_FRM_CLIENT_ADD)}, addClient(fm, "山田太郎", "ヤマダタロウ", "1941/05/01", True, "102"))
         Assert.Equal({"1", "2"}, clientIds())
     End Sub
 
@@ -137,10 +137,10 @@ Public Class ScreenTests
                       fm.rdoAll.Checked = True
                       Return Ui.Run(Sub() fm.cmdEntry.PerformClick(), DialogResult.Yes)
                   End Function
-        Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_ADD)}, add("suzuki", "pass2", "pass2"))
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_CLIENT_NAME_DOUBLE)}, add("suzuki", "pass3", "pass3"))
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_SAME)}, add("tanaka", "pass3", "pass4"))
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_USER_PWD_CHAR)}, add("tanaka", "pa ss!", "pa ss!"))
+        Assert.Equal({Msg.getMsg(eMsg.MSG_FRM_CLIENT_ADD)}, add("suzuki", "pass2", "pass2"))
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_CLIENT_NAME_DOUBLE)}, add("suzuki", "pass3", "pass3"))
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_USER_PWD_SAME)}, add("tanaka", "pass3", "pass4"))
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_USER_PWD_CHAR)}, add("tanaka", "pa ss!", "pa ss!"))
         SqlAbstract.Create().setUserAdd("3", "sato", "pass3", "")
 
         fm.rdoChg.Checked = True
@@ -159,7 +159,7 @@ Public Class ScreenTests
         fm.rdoDel.Checked = True
         For Each iIdx As Integer In {2, 1}
             fm.cmbId.SelectedIndex = iIdx
-            Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_CLIENT_DEL)}, Ui.Run(Sub() fm.cmdEntry.PerformClick(), DialogResult.Yes))
+            Assert.Equal({Msg.getMsg(eMsg.MSG_FRM_CLIENT_DEL)}, Ui.Run(Sub() fm.cmdEntry.PerformClick(), DialogResult.Yes))
         Next
         Assert.Equal({1}, fm.cmbId.Items.Cast(Of Object)().Select(Function(o) CInt(o)))
     End Sub
@@ -252,7 +252,7 @@ Public Class ScreenTests
 
         fv.dataGrid1(0, 0) = "36.5"
         fv.dataGrid1(1, 0) = "80"
-        Assert.Equal({Msg.getMsg(eMsgPlanet.MSG_FRM_VITAL_ADD)}, Ui.Run(Sub() fv.cmdUpdate.PerformClick(), DialogResult.Yes))
+        Assert.Equal({Msg.getMsg(eMsg.MSG_FRM_VITAL_ADD)}, Ui.Run(Sub() fv.cmdUpdate.PerformClick(), DialogResult.Yes))
         Assert.Equal({"36.5|80||||"}, storedVitals())
         Assert.Equal("36.5", fv.dataGrid1(0, 0))
 
@@ -264,16 +264,16 @@ Public Class ScreenTests
         ' The chart is redrawn on a resize before the check has seen the cell.
         fv.Width += 10
         Dim shown As List(Of String) = Ui.Run(Sub() fv.cmdUpdate.PerformClick(), DialogResult.Yes)
-        Assert.EndsWith("2行目に" & Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_DIGIT), shown.Last())
+        Assert.EndsWith("2行目に" & Msg.getMsg(eMsg.ERR_FRM_VITAL_DIGIT), shown.Last())
         fv.dataGrid1(1, 0) = "90"
         fv.dataGrid1(0, 0) = "300"
         shown = Ui.Run(Sub() fv.cmdUpdate.PerformClick(), DialogResult.Yes)
-        Assert.EndsWith("1行目に" & Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_DOUBLE), shown.Last())
+        Assert.EndsWith("1行目に" & Msg.getMsg(eMsg.ERR_FRM_VITAL_DOUBLE), shown.Last())
         Assert.Equal({"36.5|90|0|0|0|0"}, storedVitals())
 
         ' Unsaved changes keep the screen open; クリア drops them and the chart.
         shown = Ui.Run(Sub() fv.cmdCancel.PerformClick(), DialogResult.OK)
-        Assert.EndsWith(Msg.getMsg(eMsgPlanet.ERR_FRM_VITAL_CHG), shown.Single())
+        Assert.EndsWith(Msg.getMsg(eMsg.ERR_FRM_VITAL_CHG), shown.Single())
         Assert.True(fv.Visible)
         fv.cmdCrear.PerformClick()
         Assert.Null(fv.dataGrid1.DataSource)
@@ -306,7 +306,7 @@ Public Class ScreenTests
                 fd.cmbTime.SelectedIndex = 10
                 fd.cmdChg.PerformClick()
             End Sub)
-        Assert.Equal({Msg.getMsg(eMsgPlanet.ERR_FRM_DATETIME_NOTIME), Msg.getMsg(eMsgPlanet.ERR_FRM_DATETIME_EQUAL)}, shown)
+        Assert.Equal({Msg.getMsg(eMsg.ERR_FRM_DATETIME_NOTIME), Msg.getMsg(eMsg.ERR_FRM_DATETIME_EQUAL)}, shown)
         Dim strNew As String = dtDay.ToString("MM/dd") & " 10時"
         Assert.Equal(strNew, fv.dataGrid1.TableStyles(0).GridColumnStyles(1).HeaderText)
         Assert.Equal(strNew, fv.dataGrid1.TableStyles(0).GridColumnStyles(1).PropertyDescriptor.Name)

@@ -3,7 +3,7 @@
 ''' Inserting, removing or reordering a member shifts the number of every later member; new codes
 ''' are safest appended at the end.
 ''' </summary>
-Public Enum eMsgPlanet
+Public Enum eMsg
   ERR_TAITOL = 0
   ERR_EXIT                      '終了確認メッセージ
   ERR_LICENSE_KEY               'キーファイル作成エラー
