@@ -82,9 +82,9 @@ Public Class FrmClientEntry
             End If
             'IDリスト
             cmbId.Items.Clear()
-            UtilShard.getClientIdList(cmbId)
+            UtilShared.getClientIdList(cmbId)
             ' The next ID is the current maximum plus one, selected as the last item.
-            cmbId.Items.Add(UtilShard.getMaxClientId() + 1)
+            cmbId.Items.Add(UtilShared.getMaxClientId() + 1)
             cmbId.SelectedIndex = cmbId.Items.Count - 1
 
             ' Setting SelectedIndex fires getClient; clearing afterwards leaves the fields blank
@@ -128,7 +128,7 @@ Public Class FrmClientEntry
             End If
             'IDリスト
             cmbId.Items.Clear()
-            UtilShard.getClientIdList(cmbId)
+            UtilShared.getClientIdList(cmbId)
             '
             controlClear()
         End If
@@ -182,7 +182,7 @@ Public Class FrmClientEntry
             Return False
         End If
         '数値
-        If UtilShard.chkDigit(cmbId.Text.Trim) = False Then
+        If UtilShared.chkDigit(cmbId.Text.Trim) = False Then
             MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_ID), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
@@ -202,7 +202,7 @@ Public Class FrmClientEntry
             Return False
         End If
         'カナ
-        If UtilShard.chkKatakana(txtFurigana.Text.Trim) = False Then
+        If UtilShared.chkKatakana(txtFurigana.Text.Trim) = False Then
             MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_KANA), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
@@ -212,7 +212,7 @@ Public Class FrmClientEntry
         End If
 
         '英数小文字大文字
-        If UtilShard.chkAlphaDigit(txtSickRoomNo.Text.Trim) = False Then
+        If UtilShared.chkAlphaDigit(txtSickRoomNo.Text.Trim) = False Then
             MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_SICK_ROOM_NO), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
@@ -265,7 +265,7 @@ Public Class FrmClientEntry
         cmbId.Enabled = False
         cmbId.Items.Clear()
 
-        cmbId.Items.Add(UtilShard.getMaxClientId() + 1)
+        cmbId.Items.Add(UtilShared.getMaxClientId() + 1)
         cmbId.SelectedIndex = cmbId.Items.Count - 1
         ' Clears what getClient may have shown when SelectedIndex changed.
         controlClear()
@@ -286,7 +286,7 @@ Public Class FrmClientEntry
         cmbId.Enabled = True
         cmbId.Items.Clear()
 
-        UtilShard.getClientIdList(cmbId)
+        UtilShared.getClientIdList(cmbId)
         controlClear()
 
         cmdSel.Enabled = True
@@ -304,7 +304,7 @@ Public Class FrmClientEntry
         cmbId.Enabled = True
         cmbId.Items.Clear()
 
-        UtilShard.getClientIdList(cmbId)
+        UtilShared.getClientIdList(cmbId)
         controlClear()
 
         cmdSel.Enabled = True

@@ -74,11 +74,11 @@ Partial Public Class FrmSeek
         ' Any other name, including Nothing, selects the resident search.
         If fromFrmName = "FrmUserEntry" Then
             'ユーザーエントリーからの呼び出しの場合
-            Call UtilShard.getUserIdList(Me.cmbId)
+            Call UtilShared.getUserIdList(Me.cmbId)
         Else
             'ユーザーエントリー以外からの呼び出しの場合
-            Call UtilShard.getClientIdList(Me.cmbId)
-            Call UtilShard.getSickRoomNoList(Me.cmbSickRoomNo)
+            Call UtilShared.getClientIdList(Me.cmbId)
+            Call UtilShared.getSickRoomNoList(Me.cmbSickRoomNo)
         End If
 
         'データグリッドに検索結果が表示された状態でフォームが開く

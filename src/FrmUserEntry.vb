@@ -134,7 +134,7 @@ Partial Public Class FrmUserEntry
         '新規登録の場合
         '最大ID取得して表示
         cmbId.Items.Clear()
-        cmbId.Items.Add(UtilShard.getMaxUserId() + 1)
+        cmbId.Items.Add(UtilShared.getMaxUserId() + 1)
         cmbId.SelectedIndex = cmbId.Items.Count - 1
 
         Call controlClear()
@@ -155,7 +155,7 @@ Partial Public Class FrmUserEntry
         cmbId.Enabled = True
 
         cmbId.Items.Clear()
-        UtilShard.getUserIdList(cmbId)
+        UtilShared.getUserIdList(cmbId)
         Call controlClear()
         cmdSel.Enabled = True
         cmdCrear.Enabled = True
@@ -169,7 +169,7 @@ Partial Public Class FrmUserEntry
         cmbId.Enabled = True
 
         cmbId.Items.Clear()
-        UtilShard.getUserIdList(cmbId)
+        UtilShared.getUserIdList(cmbId)
         Call controlClear()
         cmdSel.Enabled = True
         cmdCrear.Enabled = False
@@ -222,8 +222,8 @@ Partial Public Class FrmUserEntry
                 Else
                     'データ登録後処理
                     .cmbId.Items.Clear()
-                    UtilShard.getUserIdList(.cmbId)
-                    .cmbId.Items.Add(UtilShard.getMaxUserId() + 1)
+                    UtilShared.getUserIdList(.cmbId)
+                    .cmbId.Items.Add(UtilShared.getMaxUserId() + 1)
                     .cmbId.SelectedIndex = .cmbId.Items.Count - 1
                     Call controlClear()
                 End If
@@ -250,7 +250,7 @@ Partial Public Class FrmUserEntry
                 Else
                     'データ登録後処理
                     .cmbId.Items.Clear()
-                    UtilShard.getUserIdList(.cmbId)
+                    UtilShared.getUserIdList(.cmbId)
 
                     Call controlClear()
                 End If
@@ -273,7 +273,7 @@ Partial Public Class FrmUserEntry
         End If
 
         '半角数値かどうか
-        If False = UtilShard.chkDigit(cmbId.Text.Trim()) Then
+        If False = UtilShared.chkDigit(cmbId.Text.Trim()) Then
             Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_ID), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If
@@ -321,7 +321,7 @@ Partial Public Class FrmUserEntry
         End If
 
         'パスワードに使用できない文字が含まれています
-        If False = UtilShard.chkPwd(txtPasswd.Text.Trim()) Then
+        If False = UtilShared.chkPwd(txtPasswd.Text.Trim()) Then
             Call MsgBox(Msg.getMsg(eMsg.ERR_FRM_USER_PWD_CHAR), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
         End If

@@ -15,7 +15,7 @@ Public Class FrmVital
         Me.pictureBox1.BackColor = System.Drawing.Color.Gray
 
         Me.cmbId.DropDownStyle = ComboBoxStyle.DropDownList
-        UtilShard.getClientIdList(cmbId)
+        UtilShared.getClientIdList(cmbId)
 
         graphViewFlg = False
 
@@ -1067,7 +1067,7 @@ Public Class FrmVital
 
                 '1行目は全て小数
                 If 0 = iRow And ("" <> tempTrim) Then
-                    If Not UtilShard.chkDouble(tempTrim) Then
+                    If Not UtilShared.chkDouble(tempTrim) Then
                         Dim dMsg As String
                         dMsg = oTable.Columns.Item(iCol).ColumnName & _
                         "の" & (iRow + 1).ToString & "行目に" & _
@@ -1079,7 +1079,7 @@ Public Class FrmVital
                         Return False
                     End If
                 ElseIf ("" <> tempTrim) Then
-                    If Not UtilShard.chkDigit(tempTrim) Then
+                    If Not UtilShared.chkDigit(tempTrim) Then
                         Dim dMsg As String
                         dMsg = oTable.Columns.Item(iCol).ColumnName & _
                         "の" & (iRow + 1).ToString & "行目に" & _

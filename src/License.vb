@@ -45,7 +45,7 @@ Public Class License
 
         Try
             ' 暗号化解除
-            strDecReg = UtilShard.DecryptRegString(strLicense)
+            strDecReg = UtilShared.DecryptRegString(strLicense)
 
             ' KeyLicense
             If License.entryLicense(strDecReg) Then
@@ -126,9 +126,9 @@ Public Class License
             ' The value written here is the one getLicense compares against m_strLicenseOk.
             If License.m_strKeyLicense = strTmp Then
                 ' 暗号化
-                Dim strEnc As String = UtilShard.EncryptRegString(m_strLicenseOk)
+                Dim strEnc As String = UtilShared.EncryptRegString(m_strLicenseOk)
                 ' 書き込み
-                If False = UtilShard.setRegst(m_rKeyName, m_rValueNameLicense, strEnc) Then
+                If False = UtilShared.setRegst(m_rKeyName, m_rValueNameLicense, strEnc) Then
                     MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_ENTYR), _
                     MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     ' The write failed and the box is already shown. Nothing is stored.
@@ -187,9 +187,9 @@ Public Class License
                 ' Normalises to zero-padded form, so 2008/6/3 becomes 2008/06/03. In a custom
                 ' format, "/" is the culture's date separator.
                 Dim strVal As String = strAddDay.ToString("yyyy/MM/dd")
-                Dim strEnc As String = UtilShard.EncryptRegString(strVal)
+                Dim strEnc As String = UtilShared.EncryptRegString(strVal)
                 ' 書き込み
-                If False = UtilShard.setRegst(m_rKeyName, m_rValueNameInstDay, strEnc) Then
+                If False = UtilShared.setRegst(m_rKeyName, m_rValueNameInstDay, strEnc) Then
                     MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_EXTRA_ENTRY), _
                     MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                     Return (False)
@@ -238,12 +238,12 @@ Public Class License
         Try
             Dim strVal As String
             Dim strReg As String
-            strReg = UtilShard.getRegst(m_rKeyName, m_rValueNameLicense)
+            strReg = UtilShared.getRegst(m_rKeyName, m_rValueNameLicense)
             If "" = strReg Then
                 Return (False)
             End If
 
-            strVal = UtilShard.DecryptRegString(strReg)
+            strVal = UtilShared.DecryptRegString(strReg)
             If License.m_strLicenseOk <> strVal Then
                 Return (False)
             Else
@@ -285,9 +285,9 @@ Public Class License
         Try
 
             ' ライセンス不許可
-            Dim strEnc As String = UtilShard.EncryptRegString(m_strLicenseNo)
+            Dim strEnc As String = UtilShared.EncryptRegString(m_strLicenseNo)
             ' 書き込み
-            If False = UtilShard.setRegst(m_rKeyName, m_rValueNameLicense, strEnc) Then
+            If False = UtilShared.setRegst(m_rKeyName, m_rValueNameLicense, strEnc) Then
                 MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_INIT_LICENSE), _
                 MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
                 Return (False)
@@ -297,8 +297,8 @@ Public Class License
             Dim strDate As Date = System.DateTime.Now
             ' Same yyyy/MM/dd form that entryExtra writes and getInstDate returns.
             Dim strVal As String = strDate.ToString("yyyy/MM/dd")
-            Dim strEncDate As String = UtilShard.EncryptRegString(strVal)
-            If False = UtilShard.setRegst(m_rKeyName, m_rValueNameInstDay, strEncDate) Then
+            Dim strEncDate As String = UtilShared.EncryptRegString(strVal)
+            If False = UtilShared.setRegst(m_rKeyName, m_rValueNameInstDay, strEncDate) Then
                 MsgBox(Msg.getMsg(eMsg.ERR_LICENSE_INIT_EXTRA), _
                 MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
                 Return (False)
@@ -342,9 +342,9 @@ Public Class License
         Try
             Dim strDate As String = ""
             Dim strReg As String
-            strReg = UtilShard.getRegst(m_rKeyName, m_rValueNameInstDay)
+            strReg = UtilShared.getRegst(m_rKeyName, m_rValueNameInstDay)
             If "" <> strReg Then
-                strDate = UtilShard.DecryptRegString(strReg)
+                strDate = UtilShared.DecryptRegString(strReg)
             End If
 
             ' Exact string compare. An empty value or one equal to m_strStartDate triggers
@@ -359,8 +359,8 @@ Public Class License
                 End If
                 ' Re-read so the returned date is the value actually stored, after an
                 ' encrypt/decrypt round trip.
-                strReg = UtilShard.getRegst(m_rKeyName, m_rValueNameInstDay)
-                strDate = UtilShard.DecryptRegString(strReg)
+                strReg = UtilShared.getRegst(m_rKeyName, m_rValueNameInstDay)
+                strDate = UtilShared.DecryptRegString(strReg)
             End If
             Return (strDate)
 

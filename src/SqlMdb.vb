@@ -150,7 +150,7 @@ Public Class SqlMdb
                         Dim strPasswdbCrypto As String
                         Dim strPasswd As String
                         strPasswdbCrypto = oDr("PASSWD")
-                        strPasswd = UtilShard.DecryptString(strPasswdbCrypto)
+                        strPasswd = UtilShared.DecryptString(strPasswdbCrypto)
                         If Not strPwd = strPasswd Then
                             ' Only the first row with an equal NAME is tested. A wrong password
                             ' ends the search instead of trying further rows with the same NAME.
@@ -610,7 +610,7 @@ Public Class SqlMdb
             Dim strSql As String
 
             ' パスワード暗号化
-            strPasswdbCrypto = UtilShard.EncryptString(strPasswd)
+            strPasswdbCrypto = UtilShared.EncryptString(strPasswd)
             m_oCommand.Parameters.Clear()
             strSql = "INSERT INTO USER_MST(ID,NAME,PASSWD,AUTHORITY,ENTRY_DATE,ENTRY_USER_ID) "
             strSql = strSql & "VALUES("
@@ -660,7 +660,7 @@ Public Class SqlMdb
             Dim strSql As String
 
             ' パスワード暗号化
-            strPasswdbCrypto = UtilShard.EncryptString(strPasswd)
+            strPasswdbCrypto = UtilShared.EncryptString(strPasswd)
             m_oCommand.Parameters.Clear()
             strSql = "UPDATE USER_MST SET "
             strSql = strSql & "NAME=?"
@@ -903,7 +903,7 @@ Public Class SqlMdb
                         ' パスワードの場合
                     ElseIf "PASSWD" = dr.GetName(iRow) Then
                         Dim strPasswdbDef As String
-                        strPasswdbDef = UtilShard.DecryptString(dr(iRow))
+                        strPasswdbDef = UtilShared.DecryptString(dr(iRow))
                         oRow(iRow) = strPasswdbDef
                     Else
                         oRow(iRow) = dr(iRow)

@@ -39,6 +39,6 @@ CREATE TABLE VITAL (
     UP_USER_ID INT,
     DEL_FLG TEXT
 );
--- The first staff user, admin with the password admin. PASSWD is UtilShard.EncryptString("admin").
+-- The first staff user, admin with the password admin. PASSWD is UtilShared.EncryptString("admin").
 INSERT INTO USER_MST (ID, NAME, PASSWD, AUTHORITY, ENTRY_DATE, ENTRY_USER_ID)
 VALUES (1, 'admin', 'gGBmzlMg8xQ=', '1', '2026-12-15 00:00:00', 0);

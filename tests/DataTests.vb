@@ -56,7 +56,7 @@ Public Class DataTests
             oConn.Open()
             Dim oCmd As SqliteCommand = oConn.CreateCommand()
             oCmd.CommandText = "SELECT PASSWD FROM USER_MST WHERE ID=2"
-            Assert.Equal(UtilShard.EncryptString("pass2"), oCmd.ExecuteScalar())
+            Assert.Equal(UtilShared.EncryptString("pass2"), oCmd.ExecuteScalar())
         End Using
         Dim dt As New DataTable
         Assert.True(sql.getUserList(dt, "2", ""))

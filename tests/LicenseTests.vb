@@ -10,7 +10,7 @@ Public Class LicenseTests
         Assert.False(License.getLicense())
 
         ' Well formed (it decrypts), but not a licence key.
-        Dim strKey As String = UtilShard.EncryptRegString("12345678NotTheLicenseKeyAtAll")
+        Dim strKey As String = UtilShared.EncryptRegString("12345678NotTheLicenseKeyAtAll")
         Dim bln As Boolean = True
         Dim shown As List(Of String) = Ui.Run(Sub() bln = License.entry(strKey), DialogResult.OK)
 

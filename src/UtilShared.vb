@@ -4,7 +4,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Text.RegularExpressions
 
-Public Class UtilShard
+Public Class UtilShared
 
     '**************************************************
     'デリゲート変数/共有関数
