@@ -32,10 +32,10 @@ Public Class FrmDateTime
 
         m_oTable = oTable
 
-        Dim i_ As Integer
+        Dim i As Integer
         ' Items are "00時" to "23時", so the list index equals the hour.
-        For i_ = 0 To 23
-            Me.cmbTime.Items.Add(String.Format("{0:D2}", i_) & "時")
+        For i = 0 To 23
+            Me.cmbTime.Items.Add(String.Format("{0:D2}", i) & "時")
         Next
         Me.cmbTime.DropDownStyle = ComboBoxStyle.DropDownList
 
@@ -92,7 +92,7 @@ Public Class FrmDateTime
 
         nameChk = False
 
-        Dim i_ As Integer
+        Dim i As Integer
 
         If 0 > cmbTime.SelectedIndex Then
             MsgBox(Msg.getMsg(eMsg.ERR_FRM_DATETIME_NOTIME), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
@@ -106,8 +106,8 @@ Public Class FrmDateTime
 
         ' Stops at Count - 2 to skip the last column, the one being renamed, which the check above
         ' already covers.
-        For i_ = 0 To m_oTable.Columns.Count - 2
-            If Me.lblAfterData.Text = m_oTable.Columns(i_).ColumnName Then
+        For i = 0 To m_oTable.Columns.Count - 2
+            If Me.lblAfterData.Text = m_oTable.Columns(i).ColumnName Then
                 MsgBox(lblAfterData.Text & Msg.getMsg(eMsg.ERR_FRM_DATETIME_DOUBLE), MsgBoxStyle.Critical, Msg.getMsg(eMsg.ERR_TAITOL))
                 Exit Function
             End If

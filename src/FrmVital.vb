@@ -511,7 +511,7 @@ Public Class FrmVital
         Dim dv As DataView
 
         Dim iDataWidth As Integer
-        Dim iDataStause As Integer = 50      'データ開始位置
+        Dim iDataStart As Integer = 50      'データ開始位置
         'データを設定
         dv = dataGrid1.DataSource
 
@@ -522,9 +522,9 @@ Public Class FrmVital
         ' The first column sits at x 50 and the last at the box width minus 40. With 384 px and 5
         ' columns the spacing is 294 / 4 = 73.5 px. A single column divides by 1 instead of 0.
         If 1 < data1.Columns.Count Then
-            dDataMarginY = (iWidth - iMarginWidth - iDataStause) / (data1.Columns.Count - 1)
+            dDataMarginY = (iWidth - iMarginWidth - iDataStart) / (data1.Columns.Count - 1)
         Else
-            dDataMarginY = (iWidth - iMarginWidth - iDataStause) / data1.Columns.Count
+            dDataMarginY = (iWidth - iMarginWidth - iDataStart) / data1.Columns.Count
         End If
 
         Dim dHightStep(iValueMax.Length) As Double
@@ -554,7 +554,7 @@ Public Class FrmVital
                     Dim nowData As String = data1.Rows.Item(iRow).Item(iCol).Trim
 
                     If Double.TryParse(nowData, Nothing) Then
-                        st.X = CInt(dDataMarginY * iCol + iDataStause)
+                        st.X = CInt(dDataMarginY * iCol + iDataStart)
                         ' Maps a value to y, measured from the bottom margin. A temperature of 37
                         ' gives 128 - (3 * 15.4 + 10) ≈ 72. A cell that is no number counts as blank.
                         st.Y = CInt(iHeight - ((Double.Parse(nowData) - iValueMin(iRow)) * dHightStep(iRow) + iMarginHeight))
@@ -572,7 +572,7 @@ Public Class FrmVital
                     End If
 
                     If Double.TryParse(nextData, Nothing) Then
-                        ed.X = CInt(dDataMarginY * (iCol + 1) + iDataStause)
+                        ed.X = CInt(dDataMarginY * (iCol + 1) + iDataStart)
                         ed.Y = CInt(iHeight - ((Double.Parse(nextData) - iValueMin(iRow)) * dHightStep(iRow) + iMarginHeight))
                     Else
                         If Not stSave.IsEmpty And Not blSt Then
@@ -713,14 +713,14 @@ Public Class FrmVital
         Next iVaty
 
         Dim iDataWidth As Integer
-        Dim iDataStause As Integer = 30
+        Dim iDataStart As Integer = 30
 
 
         Dim dDataMarginY As Double = 0
         If 1 < data1.Columns.Count Then
-            dDataMarginY = (iWidth - iMarginWidth - iDataStause) / (data1.Columns.Count - 1)
+            dDataMarginY = (iWidth - iMarginWidth - iDataStart) / (data1.Columns.Count - 1)
         Else
-            dDataMarginY = (iWidth - iMarginWidth - iDataStause) / data1.Columns.Count
+            dDataMarginY = (iWidth - iMarginWidth - iDataStart) / data1.Columns.Count
         End If
 
         ' One unit of the 10 to 180 scale is 108 / 170 ≈ 0.64 px.
@@ -743,7 +743,7 @@ Public Class FrmVital
                 Dim nowData As String = data1.Rows.Item(iRow).Item(iCol).Trim
 
                 If "" <> nowData Then
-                    st.X = CInt(dDataMarginY * iCol + iDataStause)
+                    st.X = CInt(dDataMarginY * iCol + iDataStart)
                     st.Y = CInt(iHeight - ((Double.Parse(nowData) - iCutMin) * dDataMarginHeight + iMarginHeight))
                 Else
                     If Not stSave.IsEmpty And Not blSt Then
@@ -759,7 +759,7 @@ Public Class FrmVital
                 End If
 
                 If "" <> nextData Then
-                    ed.X = CInt(dDataMarginY * (iCol + 1) + iDataStause)
+                    ed.X = CInt(dDataMarginY * (iCol + 1) + iDataStart)
                     ed.Y = CInt(iHeight - ((Double.Parse(nextData) - iCutMin) * dDataMarginHeight + iMarginHeight))
                 Else
                     If Not stSave.IsEmpty And Not blSt Then
@@ -1217,10 +1217,10 @@ Public Class FrmVital
         dv = dataGrid1.DataSource
         data1 = dv.Table
 
-        Dim iDateTimeIf As FrmDateTime
-        iDateTimeIf = New FrmDateTime(data1)
+        Dim DateTimeIf As FrmDateTime
+        DateTimeIf = New FrmDateTime(data1)
 
-        If System.Windows.Forms.DialogResult.OK = iDateTimeIf.ShowDialog Then
+        If System.Windows.Forms.DialogResult.OK = DateTimeIf.ShowDialog Then
             Dim strChg As String
             strChg = FrmDateTime.getAfterDate
 
@@ -1233,7 +1233,7 @@ Public Class FrmVital
             ' Makes the next save check that the renamed column holds a reading.
             m_colNameChgFlg = True
         End If
-        iDateTimeIf.Dispose()
+        DateTimeIf.Dispose()
 
     End Sub
 
