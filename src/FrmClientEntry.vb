@@ -142,7 +142,6 @@ Public Class FrmClientEntry
     '-----------------------------------------------------------------------------
     Private Function day_check(ByVal day As String) As Boolean
         Dim d As Date
-        Dim s_data As String
 
         Try
             d = DateTime.Parse(day)
@@ -151,10 +150,9 @@ Public Class FrmClientEntry
             Return False
         End Try
 
-        s_data = day
         ' Parse accepts many layouts, so this also demands a four-digit year followed by '/' at
         ' index 4; the length test keeps Chars(4) in range.
-        If s_data.Length < 5 OrElse "/" <> s_data.Chars(4) Then
+        If day.Length < 5 OrElse "/" <> day.Chars(4) Then
             '正常な日付だけど、和暦でのチェックのため
             MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_BATHDAY_SURA), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
             Return False
@@ -169,8 +167,6 @@ Public Class FrmClientEntry
     ''' are checked in every mode, so delete needs a loaded record in the disabled fields.
     ''' </summary>
     Private Function Entry_Check() As Boolean
-        Dim dt As DataTable
-        Dim sql As SqlAbstract
         '必須
         If rdoAdd.Checked = False And rdoChg.Checked = False And rdoDel.Checked = False Then
             MsgBox(Msg.getMsg(eMsg.ERR_FRM_CLIENT_DATASEL), MsgBoxStyle.Exclamation, Msg.getMsg(eMsg.ERR_TAITOL))
@@ -396,7 +392,7 @@ Public Class FrmClientEntry
 		Try
 			Dim prevDay As String = txtBirthday.Text.Trim
 			Dim prevDt As DateTime = DateTime.Parse(prevDay)
-			Dim todayDt As DateTime = DateTime.Parse(Today)
+			Dim todayDt As DateTime = Today
 			Dim prevDayVal As Integer
 			Dim todayDayVal As Integer
 			Dim age As Integer
@@ -432,7 +428,7 @@ Public Class FrmClientEntry
 
         '検索
         Me.Hide()
-        Dim FrmSeek As New FrmSeek(Me.Name.ToString)
+        Dim FrmSeek As New FrmSeek(Me.Name)
         If FrmSeek.ShowDialog() = DialogResult.OK Then
 
             setFrmData(FrmSeek.rowSel)

@@ -27,7 +27,7 @@ Public Class FrmLogin
         strPasswd = Trim$(txtPasswd.Text)
         Dim strHostChar As String = Trim$(txtHostChar.Text)
 
-        bln = CBool(oSql.openDatabase(strUserName, strPasswd, strHostChar))
+        bln = oSql.openDatabase(strUserName, strPasswd, strHostChar)
 
         If bln = True Then
             MyBase.DialogResult = DialogResult.OK

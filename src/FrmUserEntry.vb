@@ -67,7 +67,7 @@ Partial Public Class FrmUserEntry
 
         Call Me.Hide()
 
-        Dim frmClientSeek As FrmSeek = New FrmSeek(Me.Name.ToString)
+        Dim frmClientSeek As FrmSeek = New FrmSeek(Me.Name)
         If frmClientSeek.ShowDialog() = DialogResult.OK Then
             Call setFrmData(FrmSeek.rowSel)
         End If

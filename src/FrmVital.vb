@@ -333,7 +333,7 @@ Public Class FrmVital
         Me.Hide()
 
         Dim SeekIf As FrmSeek
-        SeekIf = New FrmSeek(Me.Name.ToString)
+        SeekIf = New FrmSeek(Me.Name)
 
         If (SeekIf.ShowDialog() = DialogResult.OK) Then
             Me.cmbId.Text = CType(FrmSeek.rowSel(0), String)
@@ -510,7 +510,6 @@ Public Class FrmVital
         Dim data1 As DataTable
         Dim dv As DataView
 
-        Dim iDataWidth As Integer
         Dim iDataStart As Integer = 50      'データ開始位置
         'データを設定
         dv = dataGrid1.DataSource
@@ -602,8 +601,6 @@ Public Class FrmVital
         g.Dispose()
 
         ' Lets OnResize redraw the chart at the new size.
-        graphViewFlg = True
-
         graphViewFlg = True
     End Sub
 
@@ -712,7 +709,6 @@ Public Class FrmVital
             g.DrawString(iValue.ToString, l1, Brushes.White, iAdjaX, (iHeight - (iVaty * dStepHeihgt + iMarginX)))
         Next iVaty
 
-        Dim iDataWidth As Integer
         Dim iDataStart As Integer = 30
 
 
@@ -1031,7 +1027,7 @@ Public Class FrmVital
 
                     ' A stored "0" against a blank cell is the same empty reading and is not
                     ' written. Any other difference updates the whole row once.
-                    If Not (CType(0, String) = strBef.Trim) Or Not ("" = strAft.Trim) Then
+                    If Not ("0" = strBef.Trim) Or Not ("" = strAft.Trim) Then
                         sqlA.setVitalList(dtDataChg.Rows.Item(i), Me.cmbId.Text)
                         Exit For
                     End If

@@ -56,15 +56,10 @@ Public Class SqlMdb
     ' @return DBパス
     '
     Private Function getDbPath() As String
-        Dim strDbPath As String
-        Dim stDbPath As String
-
         Try
 
             ' DBファイルはapp.dllと同じ所にあると仮定
-            strDbPath = Application.StartupPath
-            stDbPath = strDbPath
-            getDbPath = stDbPath
+            getDbPath = Application.StartupPath
         Catch ex As Exception
             Dim stack As StackFrame
             Dim trace As StackTrace
@@ -105,7 +100,6 @@ Public Class SqlMdb
         Dim strChar As String
         Dim strCnctstr As String
         Dim bRetCheck As Boolean = False
-        Dim strLogin As String
         Dim strDbPathName As String
 
         Try
@@ -129,7 +123,6 @@ Public Class SqlMdb
             strId = Trim(strUidPara)
             strPwd = Trim(strPwdPara)
             strChar = Trim(strCharPara)
-            strLogin = strId & "/" & strPwd
 
             'ログインIDとパスワード、キャラクタセットをテーブルから取得する。
             m_oCommand.Parameters.Clear()
@@ -141,9 +134,6 @@ Public Class SqlMdb
             Try
                 'レコード値がある場合、ログインID、パスワードを設定する。
                 While oDr.Read()
-                    Dim sTmpValue As String
-
-                    sTmpValue = oDr("NAME")
                     ' Jet's "=" ignores case. This VB comparison is case-sensitive under Option
                     ' Compare Binary, so it narrows the database match to an exact one.
                     If strId = oDr("NAME") Then
@@ -902,9 +892,7 @@ Public Class SqlMdb
                         oRow(iRow) = ""
                         ' パスワードの場合
                     ElseIf "PASSWD" = dr.GetName(iRow) Then
-                        Dim strPasswdbDef As String
-                        strPasswdbDef = UtilShared.DecryptString(dr(iRow))
-                        oRow(iRow) = strPasswdbDef
+                        oRow(iRow) = UtilShared.DecryptString(dr(iRow))
                     Else
                         oRow(iRow) = dr(iRow)
                     End If
