@@ -67,11 +67,11 @@ Partial Public Class FrmUserEntry
 
         Call Me.Hide()
 
-        Dim frmClientSeek As FrmSeek = New FrmSeek(Me.Name)
-        If frmClientSeek.ShowDialog() = DialogResult.OK Then
+        Dim frmUserSeek As FrmSeek = New FrmSeek(Me.Name)
+        If frmUserSeek.ShowDialog() = DialogResult.OK Then
             Call setFrmData(FrmSeek.rowSel)
         End If
-        frmClientSeek.Dispose()
+        frmUserSeek.Dispose()
         Call Me.Show()
 
     End Sub

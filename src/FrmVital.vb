@@ -34,7 +34,7 @@ Public Class FrmVital
     End Sub
 
 
-#Region " 定数定義 "
+#Region " 変数定義 "
 
     'フォームサイズ変更の時使われる
     Dim szFrmold As System.Drawing.Size

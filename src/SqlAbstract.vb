@@ -53,11 +53,11 @@ Public MustInherit Class SqlAbstract
 	'-------------------------------------------------------
 	Public MustOverride Function setClientAdd( _
                ByVal strId As String, _
-               ByVal iSex As String, _
+               ByVal strSex As String, _
                ByVal strName As String, _
                ByVal strFurigana As String, _
                ByVal strBirthday As String, _
-               ByVal txtSickRoomNo As String) As Boolean
+               ByVal strSickRoomNo As String) As Boolean
 
 	'-------------------------------------------------------
 	'  関数名  : setClientChg
@@ -68,11 +68,11 @@ Public MustInherit Class SqlAbstract
 	'-------------------------------------------------------
 	Public MustOverride Function setClientChg( _
                ByVal strId As String, _
-               ByVal iSex As String, _
+               ByVal strSex As String, _
                ByVal strName As String, _
                ByVal strFurigana As String, _
                ByVal strBirthday As String, _
-               ByVal txtSickRoomNo As String) As Boolean
+               ByVal strSickRoomNo As String) As Boolean
 
 	'-------------------------------------------------------
 	'  関数名  : setClientDel
@@ -126,7 +126,7 @@ Public MustInherit Class SqlAbstract
 	' 引数: 	要素を入れるテーブル、検索条件
 	' 備考: 	
 	Public MustOverride Function getClientList(ByVal table As DataTable, _
-                                          ByVal strId As String, ByVal strClientName As String, ByVal txtSickRoomNo As String) As Boolean
+                                          ByVal strId As String, ByVal strClientName As String, ByVal strSickRoomNo As String) As Boolean
 	''' <summary>
 	''' Third getClientList overload, which adds a birthday filter to the name and room filters. The
 	''' overloads differ only in how many String arguments they take: two, four or five. Because
@@ -134,7 +134,7 @@ Public MustInherit Class SqlAbstract
 	''' where the room number belongs still compiles and is sent through as the wrong filter.
 	''' </summary>
 	Public MustOverride Function getClientList(ByVal table As DataTable, _
-                                          ByVal strId As String, ByVal strClientName As String, ByVal strBirthday As String, ByVal txtSickRoomNo As String) As Boolean
+                                          ByVal strId As String, ByVal strClientName As String, ByVal strBirthday As String, ByVal strSickRoomNo As String) As Boolean
 
 	'◆◇--------------------------------------------------------------------------------
 	'◆ユーザテーブル操作メソッド

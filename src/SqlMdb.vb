@@ -206,9 +206,9 @@ Public Class SqlMdb
     ' @param strName          名前
     ' @param strFurigana      ふりがな
     ' @param strBirthday      生年月日
-    ' @param txtSickRoomNo    病室番号
+    ' @param strSickRoomNo    病室番号
     '
-    Public Overrides Function setClientAdd(ByVal strId As String, ByVal strSex As String, ByVal strName As String, ByVal strFurigana As String, ByVal strBirthday As String, ByVal txtSickRoomNo As String) As Boolean
+    Public Overrides Function setClientAdd(ByVal strId As String, ByVal strSex As String, ByVal strName As String, ByVal strFurigana As String, ByVal strBirthday As String, ByVal strSickRoomNo As String) As Boolean
         Try
             Dim strSql As String
 
@@ -235,7 +235,7 @@ Public Class SqlMdb
             Call addParam(OleDbType.VarWChar, strSex.Trim)
             'SICKROOM_NO
             strSql = strSql & "?,"
-            Call addParam(OleDbType.VarWChar, txtSickRoomNo.Trim)
+            Call addParam(OleDbType.VarWChar, strSickRoomNo.Trim)
             ' ENTRY_DATE
             strSql = strSql & "#" & Date.Now & "#,"
             ' ENTRY_USER_ID
@@ -270,9 +270,9 @@ Public Class SqlMdb
     ' @param strName          名前
     ' @param strFurigana      ふりがな
     ' @param strBirthday      生年月日
-    ' @param txtSickRoomNo    病室番号
+    ' @param strSickRoomNo    病室番号
     '
-    Public Overrides Function setClientChg(ByVal strId As String, ByVal strSex As String, ByVal strName As String, ByVal strFurigana As String, ByVal strBirthday As String, ByVal txtSickRoomNo As String) As Boolean
+    Public Overrides Function setClientChg(ByVal strId As String, ByVal strSex As String, ByVal strName As String, ByVal strFurigana As String, ByVal strBirthday As String, ByVal strSickRoomNo As String) As Boolean
 
         Try
             Dim strSql As String
@@ -293,7 +293,7 @@ Public Class SqlMdb
             Call addParam(OleDbType.VarWChar, strSex.Trim)
             ' SICKROOM_NO
             strSql = strSql & "SICKROOM_NO=?,"
-            Call addParam(OleDbType.VarWChar, txtSickRoomNo.Trim)
+            Call addParam(OleDbType.VarWChar, strSickRoomNo.Trim)
             ' UP DATE
             strSql = strSql & "UP_DATE=#" & Date.Now & "#,"
             ' UP USER
@@ -505,10 +505,10 @@ Public Class SqlMdb
     ' @param table          データテーブルオブジェクト
     ' @param strId          ID
     ' @param strClientName  名前
-    ' @param txtSickRoomNo  病室番号
+    ' @param strSickRoomNo  病室番号
     '
-    Public Overrides Function getClientList(ByVal table As DataTable, ByVal strId As String, ByVal strClientName As String, ByVal txtSickRoomNo As String) As Boolean
-        Return getClientList(table, strId, strClientName, "", txtSickRoomNo)
+    Public Overrides Function getClientList(ByVal table As DataTable, ByVal strId As String, ByVal strClientName As String, ByVal strSickRoomNo As String) As Boolean
+        Return getClientList(table, strId, strClientName, "", strSickRoomNo)
     End Function
 
     ''
@@ -518,9 +518,9 @@ Public Class SqlMdb
     ' @param strId          ID
     ' @param strClientName  名前
     ' @param strBirthday    生年月日
-    ' @param txtSickRoomNo  病室番号
+    ' @param strSickRoomNo  病室番号
     '
-    Public Overrides Function getClientList(ByVal table As DataTable, ByVal strId As String, ByVal strClientName As String, ByVal strBirthday As String, ByVal txtSickRoomNo As String) As Boolean
+    Public Overrides Function getClientList(ByVal table As DataTable, ByVal strId As String, ByVal strClientName As String, ByVal strBirthday As String, ByVal strSickRoomNo As String) As Boolean
 
         Dim oDr As OleDbDataReader = Nothing
 
@@ -553,10 +553,10 @@ Public Class SqlMdb
                 Call addParam(OleDbType.Date, CDate(strBirthday))
             End If
 
-            If "" <> txtSickRoomNo.Trim() Then
+            If "" <> strSickRoomNo.Trim() Then
                 ' SICKROOM_NO
                 strSql = strSql & " AND SICKROOM_NO = ? "
-                Call addParam(OleDbType.VarWChar, txtSickRoomNo.Trim())
+                Call addParam(OleDbType.VarWChar, strSickRoomNo.Trim())
             End If
 
             strSql = strSql & " ORDER BY ID "

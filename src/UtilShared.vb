@@ -78,15 +78,15 @@ Public Class UtilShared
     '******************************************************************
     '機能：ユーザーマスタの件数と最大件数分のコンボボックスの値をセットする
     '	パラメーター：
-    '		[in] cmbClientId：ユーザー表示コンボボックス
+    '		[in] cmbUserId：ユーザー表示コンボボックス
     '							ユーザーマスタ件数分と最大数分の項目が返される
     '	返信：なし
     '******************************************************************
-    Public Shared Sub getUserIdList(ByVal cmbClientId As ComboBox)
+    Public Shared Sub getUserIdList(ByVal cmbUserId As ComboBox)
         Try
             Dim objSql As SqlAbstract = SqlAbstract.Create
 
-            objSql.getUserIdList(cmbClientId)
+            objSql.getUserIdList(cmbUserId)
 
         Catch Exp As Exception
             Dim st As Diagnostics.StackFrame = New Diagnostics.StackFrame(True)
